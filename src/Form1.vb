@@ -221,9 +221,9 @@ Public Class Form1
         End If
 
         ' The preview is looked up as the list entry plus ".jpg". For example, "chair.nif" maps to
-        ' Bilder\chair.nif.jpg.
-        If IO.File.Exists(Application.StartupPath + "\Bilder\" + ListBox2.SelectedItem + ".jpg") Then
-            PictureBox1.Image = Image.FromFile(Application.StartupPath + "\Bilder\" + ListBox2.SelectedItem + ".jpg")
+        ' Bilder/chair.nif.jpg.
+        If IO.File.Exists(Application.StartupPath + "/Bilder/" + ListBox2.SelectedItem + ".jpg") Then
+            PictureBox1.Image = Image.FromFile(Application.StartupPath + "/Bilder/" + ListBox2.SelectedItem + ".jpg")
         Else
             selection = True
             MsgBox("Keine Vorschau gefunden")
@@ -275,11 +275,11 @@ Public Class Form1
         gNew.DrawImage(bmpOrig, New Rectangle(0, 0, nWid, nHgt), New Rectangle(0, 0, bmpOrig.Width, bmpOrig.Height), GraphicsUnit.Pixel)
 
         gNew.Dispose()
-        If Not IO.Directory.Exists(Application.StartupPath + "\Icons") Then
-            IO.Directory.CreateDirectory(Application.StartupPath + "\Icons")
+        If Not IO.Directory.Exists(Application.StartupPath + "/Icons") Then
+            IO.Directory.CreateDirectory(Application.StartupPath + "/Icons")
         End If
-        ' The size goes into the name. For example, chair.nif becomes Icons\chair.nif-64x64.ico.
-        bmpNew.Save((Application.StartupPath + "\Icons\" + ListBox2.SelectedItem + "-" + x.ToString + "x" + y.ToString + ".ico"), ImageFormat.Icon)
+        ' The size goes into the name. For example, chair.nif becomes Icons/chair.nif-64x64.ico.
+        bmpNew.Save((Application.StartupPath + "/Icons/" + ListBox2.SelectedItem + "-" + x.ToString + "x" + y.ToString + ".ico"), ImageFormat.Icon)
 
 
         bmpOrig.Dispose()

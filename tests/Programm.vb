@@ -1,0 +1,77 @@
+Imports System.IO
+
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+' Helpers that run Form1 as the program joins it. The test host runs from the SDK's folder, so
+' each in-process test first gives the process the program's own command line: Application.
+' StartupPath is then the folder of WindowsApplication1.exe and Command() holds its arguments.
+Module Programm
+    Private Declare Function mono_runtime_set_main_args Lib "__Internal" (ByVal argc As Integer, ByVal argv As String()) As Integer
+
+    Public ReadOnly Ordner As String = Path.GetDirectoryName(GetType(WindowsApplication1.Form1).Assembly.Location)
+
+    ' Empties what the program writes beside itself and gives the process its command line.
+    Public Sub Vorbereiten(ByVal ParamArray Argumente As String())
+        For Each Unterordner In New String() {"Bilder", "Icons", "NifSkope/NifBilder"}
+            If Directory.Exists(Path.Combine(Ordner, Unterordner)) Then Directory.Delete(Path.Combine(Ordner, Unterordner), True)
+        Next
+        File.Delete(Path.Combine(Ordner, "Gespeicherte Bilder.ini"))
+        Dim argv As New List(Of String) From {Path.Combine(Ordner, "WindowsApplication1.exe")}
+        argv.AddRange(Argumente)
+        mono_runtime_set_main_args(argv.Count, argv.ToArray())
+        Environment.CurrentDirectory = Ordner
+    End Sub
+
+    ' A .nif file as a model tool writes it: a text header line, then binary data.
+    Public Function Modell(ByVal Name As String) As String
+        Dim Pfad = Path.Combine(Path.GetTempPath(), Name)
+        File.WriteAllBytes(Pfad, Text.Encoding.ASCII.GetBytes("Gamebryo File Format, Version 20.2.0.7" & vbLf & Chr(0) & Chr(1)))
+        Return Pfad
+    End Function
+
+    ' Pumps the forms' messages until the condition holds or ten seconds have passed.
+    Public Function Warten(ByVal Bedingung As Func(Of Boolean)) As Boolean
+        Dim Ende = DateTime.Now.AddSeconds(10)
+        Do Until Bedingung() OrElse DateTime.Now > Ende
+            Application.DoEvents()
+            Threading.Thread.Sleep(50)
+        Loop
+        Return Bedingung()
+    End Function
+
+    ' Runs an X tool (xdotool, wmctrl) and returns what it printed.
+    Public Function X(ByVal Programm As String, ByVal Argumente As String) As String
+        Dim p = Process.Start(New ProcessStartInfo(Programm, Argumente) With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        Dim Ausgabe = p.StandardOutput.ReadToEnd()
+        p.WaitForExit()
+        Return Ausgabe
+    End Function
+
+    Public Function Fenster(ByVal Name As String) As Boolean
+        Return X("xdotool", "search --onlyvisible --name """ & Name & """") <> ""
+    End Function
+End Module
+
+' Answers every MsgBox on this thread with the given answer and keeps the texts it showed.
+Public Class Antworten
+    Implements IDisposable
+
+    Public ReadOnly Texte As New List(Of String)
+    Private WithEvents Uhr As New Timer With {.Interval = 100, .Enabled = True}
+    Private ReadOnly Antwort As DialogResult
+
+    Public Sub New(Optional ByVal Antwort As DialogResult = DialogResult.Yes)
+        Me.Antwort = Antwort
+    End Sub
+
+    Private Sub Uhr_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles Uhr.Tick
+        For Each Meldung In Application.OpenForms.Cast(Of Form).Where(Function(f) f.GetType().Name = "MessageBoxForm").ToList()
+            Texte.Add(Meldung.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Meldung))
+            Meldung.DialogResult = Antwort
+        Next
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Uhr.Dispose()
+    End Sub
+End Class
