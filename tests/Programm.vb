@@ -9,13 +9,14 @@ Module Programm
     Private Declare Function mono_runtime_set_main_args Lib "__Internal" (ByVal argc As Integer, ByVal argv As String()) As Integer
 
     Public ReadOnly Ordner As String = Path.GetDirectoryName(GetType(WindowsApplication1.Form1).Assembly.Location)
+    Public ReadOnly Ini As String = Path.Combine(Ordner, "Gespeicherte Bilder.ini")
 
     ' Empties what the program writes beside itself and gives the process its command line.
     Public Sub Vorbereiten(ByVal ParamArray Argumente As String())
         For Each Unterordner In New String() {"Bilder", "Icons", "NifSkope/NifBilder"}
             If Directory.Exists(Path.Combine(Ordner, Unterordner)) Then Directory.Delete(Path.Combine(Ordner, Unterordner), True)
         Next
-        File.Delete(Path.Combine(Ordner, "Gespeicherte Bilder.ini"))
+        File.Delete(Ini)
         Dim argv As New List(Of String) From {Path.Combine(Ordner, "WindowsApplication1.exe")}
         argv.AddRange(Argumente)
         mono_runtime_set_main_args(argv.Count, argv.ToArray())
@@ -29,15 +30,34 @@ Module Programm
         Return Pfad
     End Function
 
-    ' Pumps the forms' messages until the condition holds or ten seconds have passed.
-    Public Function Warten(ByVal Bedingung As Func(Of Boolean)) As Boolean
-        Dim Ende = DateTime.Now.AddSeconds(10)
+    ' A preview in Bilder/, 100x50 pixels: black on the left, white on the right.
+    Public Function Vorschau(ByVal Eintrag As String) As String
+        Dim Pfad = Path.Combine(Ordner, "Bilder", Eintrag & ".jpg")
+        Using Bild As New Bitmap(100, 50), g = Graphics.FromImage(Bild)
+            g.Clear(Color.White)
+            g.FillRectangle(Brushes.Black, 0, 0, 50, 50)
+            Bild.Save(Pfad, Imaging.ImageFormat.Jpeg)
+        End Using
+        Return Pfad
+    End Function
+
+    ' Pumps the forms' messages until the condition holds or the time has passed.
+    Public Function Warten(ByVal Bedingung As Func(Of Boolean), Optional ByVal Sekunden As Double = 10) As Boolean
+        Dim Ende = DateTime.Now.AddSeconds(Sekunden)
         Do Until Bedingung() OrElse DateTime.Now > Ende
             Application.DoEvents()
             Threading.Thread.Sleep(50)
         Loop
         Return Bedingung()
     End Function
+
+    ' Closes what a test left open: the forms of this thread and the viewer.
+    Public Sub Aufraeumen()
+        For Each Offen In Application.OpenForms.Cast(Of Form).ToList()
+            Offen.Dispose()
+        Next
+        X("pkill", "-f NifSkope.exe")
+    End Sub
 
     ' Runs an X tool (xdotool, wmctrl) and returns what it printed.
     Public Function X(ByVal Programm As String, ByVal Argumente As String) As String
@@ -58,11 +78,7 @@ Public Class Antworten
 
     Public ReadOnly Texte As New List(Of String)
     Private WithEvents Uhr As New Timer With {.Interval = 100, .Enabled = True}
-    Private ReadOnly Antwort As DialogResult
-
-    Public Sub New(Optional ByVal Antwort As DialogResult = DialogResult.Yes)
-        Me.Antwort = Antwort
-    End Sub
+    Public Antwort As DialogResult = DialogResult.Yes
 
     Private Sub Uhr_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles Uhr.Tick
         For Each Meldung In Application.OpenForms.Cast(Of Form).Where(Function(f) f.GetType().Name = "MessageBoxForm").ToList()
