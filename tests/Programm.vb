@@ -4,22 +4,21 @@ Imports System.IO
 
 ' Helpers that run Form1 as the program joins it. The test host runs from the SDK's folder, so
 ' each in-process test first gives the process the program's own command line: Application.
-' StartupPath is then the folder of WindowsApplication1.exe and Command() holds its arguments.
+' StartupPath is then the folder of WindowsApplication1.exe, and Command() is empty.
 Module Programm
     Private Declare Function mono_runtime_set_main_args Lib "__Internal" (ByVal argc As Integer, ByVal argv As String()) As Integer
 
     Public ReadOnly Ordner As String = Path.GetDirectoryName(GetType(WindowsApplication1.Form1).Assembly.Location)
     Public ReadOnly Ini As String = Path.Combine(Ordner, "Gespeicherte Bilder.ini")
 
-    ' Empties what the program writes beside itself and gives the process its command line.
-    Public Sub Vorbereiten(ByVal ParamArray Argumente As String())
+    ' Empties what the program writes beside itself and gives the process the program's command
+    ' line, without arguments.
+    Public Sub Vorbereiten()
         For Each Unterordner In New String() {"Bilder", "Icons", "NifSkope/NifBilder"}
             If Directory.Exists(Path.Combine(Ordner, Unterordner)) Then Directory.Delete(Path.Combine(Ordner, Unterordner), True)
         Next
         File.Delete(Ini)
-        Dim argv As New List(Of String) From {Path.Combine(Ordner, "WindowsApplication1.exe")}
-        argv.AddRange(Argumente)
-        mono_runtime_set_main_args(argv.Count, argv.ToArray())
+        mono_runtime_set_main_args(1, {Path.Combine(Ordner, "WindowsApplication1.exe")})
         Environment.CurrentDirectory = Ordner
     End Sub
 
