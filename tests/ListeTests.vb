@@ -5,8 +5,6 @@ Imports WindowsApplication1.My.MyProject
 Public Class ListeTests
     Implements IDisposable
 
-    Private ReadOnly NifBilder As String = Path.Combine(Ordner, "NifSkope/NifBilder")
-
     Public Sub Dispose() Implements IDisposable.Dispose
         Aufraeumen()
     End Sub

@@ -10,6 +10,7 @@ Module Programm
 
     Public ReadOnly Ordner As String = Path.GetDirectoryName(GetType(WindowsApplication1.Form1).Assembly.Location)
     Public ReadOnly Ini As String = Path.Combine(Ordner, "Gespeicherte Bilder.ini")
+    Public ReadOnly NifBilder As String = Path.Combine(Ordner, "NifSkope/NifBilder")
 
     ' Empties what the program writes beside itself and gives the process the program's command
     ' line, without arguments.

@@ -24,7 +24,7 @@ Public Class StartTests
         Starten("")
         Assert.True(Warten(Function() Fenster("HauptForm")))
         Assert.True(Directory.Exists(Path.Combine(Ordner, "Bilder")))
-        Assert.True(Directory.Exists(Path.Combine(Ordner, "NifSkope/NifBilder")))
+        Assert.True(Directory.Exists(NifBilder))
         File.Delete(Ini)
         X("wmctrl", "-c HauptForm")
         Assert.True(Programm.WaitForExit(10000))
@@ -37,7 +37,7 @@ Public Class StartTests
         Vorbereiten()
         Starten("'""" & Modell("stuhl.nif").Replace("/", "\") & """'")
         Assert.True(Warten(Function() Fenster("NifSkope - stuhl.nif")))
-        Assert.True(File.Exists(Path.Combine(Ordner, "NifSkope/NifBilder/stuhl.nif")))
+        Assert.True(File.Exists(Path.Combine(NifBilder, "stuhl.nif")))
         Programm.Kill()
 
         Starten("'""" & Modell("bild.png").Replace("/", "\") & """'")
@@ -46,7 +46,7 @@ Public Class StartTests
                                If Fenster("^WindowsApplication1$") Then X("xdotool", "key Return")
                                Return Fenster("HauptForm")
                            End Function))
-        Assert.False(File.Exists(Path.Combine(Ordner, "NifSkope/NifBilder/bild.png")))
+        Assert.False(File.Exists(Path.Combine(NifBilder, "bild.png")))
         Assert.False(Fenster("NifSkope - bild.png"))
     End Sub
 End Class

@@ -25,7 +25,7 @@ Public Class VorschauTests
     Public Sub EnterNimmtDieVorschauAusDemBetrachter()
         Vorbereiten()
         Forms.Form1.Show()
-        File.Copy(Modell("stuhl.nif"), Path.Combine(Ordner, "NifSkope/NifBilder/stuhl.nif"))
+        File.Copy(Modell("stuhl.nif"), Path.Combine(NifBilder, "stuhl.nif"))
         Forms.Form1.ListBox2.Items.Add("stuhl.nif")
         Using Meldungen As New Antworten()
             Forms.Form1.ListBox2.SelectedIndex = 0
@@ -52,7 +52,7 @@ Public Class VorschauTests
         Vorbereiten()
         Forms.Form1.Show()
         Vorschau("stuhl.nif")
-        File.Copy(Modell("stuhl.nif"), Path.Combine(Ordner, "NifSkope/NifBilder/stuhl.nif"))
+        File.Copy(Modell("stuhl.nif"), Path.Combine(NifBilder, "stuhl.nif"))
         Forms.Form1.ListBox2.Items.Add("stuhl.nif")
         Forms.Form1.ListBox2.SelectedIndex = 0
         GetType(Control).GetMethod("OnMouseDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Forms.Form1.ListBox2, {New MouseEventArgs(MouseButtons.Left, 2, 10, 10, 0)})
