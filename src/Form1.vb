@@ -77,7 +77,7 @@ Public Class Form1
             PictureBox1.Image = Nothing
         End If
         selection = True
-        Me.Prozess = Process.Start(Application.StartupPath + "/NifSkope/NifSkope.exe", "NifSkope/NifBilder/" + ListBox2.SelectedItem)
+        Me.Prozess = Process.Start(Application.StartupPath + "/NifSkope/NifSkope.exe", """" + Application.StartupPath + "/NifSkope/NifBilder/" + ListBox2.SelectedItem + """")
         Auswahl.Show()
     End Sub
 
@@ -100,6 +100,9 @@ Public Class Form1
                 periodDelim.WriteLine(ListBox2.Items.Item(X))
             Next
             periodDelim.Close()
+        Else
+            ' Without the tick only the "0" is written, so the box stays clear and no list returns.
+            File.WriteAllText(Application.StartupPath & "/Gespeicherte Bilder.ini", "0" & Chr(13) + Chr(10))
         End If
     End Sub
 
@@ -138,10 +141,9 @@ Public Class Form1
         Dim ArgumentenArray, ArgumentenArray2 As String()
         ArgumentenArray = commandLine.Split(".")
         Dim FileType As String = ArgumentenArray(UBound(ArgumentenArray))
-        ' The quoted command-line argument leaves a closing quote after the extension, so the
-        ' fourth character is dropped. For example, "nif" followed by a quote becomes "nif". The
-        ' last piece needs at least four characters.
-        FileType = FileType.Remove(3, 1)
+        ' A quoted command-line argument leaves a closing quote after the extension, so quotes
+        ' are dropped. For example, "nif" followed by a quote becomes "nif".
+        FileType = FileType.Replace("""", "")
         If FileType <> "nif" And _
             FileType <> "Nif" And _
             FileType <> "NIf" And _
@@ -168,9 +170,8 @@ Public Class Form1
             PictureBox1.Image.Dispose()
             PictureBox1.Image = Nothing
         End If
-        ' The viewer receives the original command line, quotes included, not the copy in
-        ' NifBilder.
-        Me.Prozess = Process.Start(Application.StartupPath + "/NifSkope/NifSkope.exe", commandLine)
+        ' The viewer receives the original file, quoted, not the copy in NifBilder.
+        Me.Prozess = Process.Start(Application.StartupPath + "/NifSkope/NifSkope.exe", """" + DateiName + """")
         Auswahl.Show()
         ' The saved list is read after the new file is copied. The loop below then leaves the new
         ' name only once, at the end of the list.
@@ -231,7 +232,7 @@ Public Class Form1
                 PictureBox1.Image.Dispose()
                 PictureBox1.Image = Nothing
             End If
-            Me.Prozess = Process.Start(Application.StartupPath + "/NifSkope/NifSkope.exe", "NifSkope/NifBilder/" + ListBox2.SelectedItem)
+            Me.Prozess = Process.Start(Application.StartupPath + "/NifSkope/NifSkope.exe", """" + Application.StartupPath + "/NifSkope/NifBilder/" + ListBox2.SelectedItem + """")
             Auswahl.Show()
         End If
     End Sub
@@ -248,13 +249,20 @@ Public Class Form1
             y = 64
         ElseIf RadioButton3.Checked Then
             ' Custom sizes are capped at 500. For example, 800 is stored back as 500 before use.
-            If TextBox1.Text > 500 Then
+            If Val(TextBox1.Text) > 500 Then
                 TextBox1.Text = 500
             End If
-            x = TextBox1.Text
-            y = TextBox1.Text
+            x = Val(TextBox1.Text)
+            y = Val(TextBox1.Text)
+            If x < 1 Then
+                MsgBox("Keine gültige Größe")
+                Exit Sub
+            End If
         End If
-
+        If IsNothing(PictureBox1.Image) Then
+            MsgBox("Keine Vorschau gefunden")
+            Exit Sub
+        End If
 
         Dim bmpOrig As New Bitmap(PictureBox1.Image)
         ' Black pixels of the preview become transparent in the icon.

@@ -23,7 +23,7 @@ Public Class ListeTests
         Assert.Equal({"c.nif"}, Forms.Form1.ListBox2.Items.Cast(Of String))
         Forms.Form1.ListBox2.Items.Add("d.nif")
         Forms.Form1.Close()
-        Assert.Equal("0" & vbLf & "c.nif" & vbLf, File.ReadAllText(Ini))
+        Assert.Equal({"0"}, File.ReadAllLines(Ini))
     End Sub
 
     ' Drops files on the list as Windows hands them over, with backslashes.

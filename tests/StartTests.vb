@@ -40,6 +40,12 @@ Public Class StartTests
         Assert.True(File.Exists(Path.Combine(NifBilder, "stuhl.nif")))
         Programm.Kill()
 
+        ' Typed unquoted, a path with a space reaches the program as two arguments.
+        Starten("'" & Modell("alter stuhl.nif").Replace("/", "\").Replace(" ", "' '") & "'")
+        Assert.True(Warten(Function() Fenster("NifSkope - alter stuhl.nif")))
+        Assert.True(File.Exists(Path.Combine(NifBilder, "alter stuhl.nif")))
+        Programm.Kill()
+
         Starten("'""" & Modell("bild.png").Replace("/", "\") & """'")
         ' Its two messages ("png", "No nif") are answered until the main window shows.
         Assert.True(Warten(Function()

@@ -25,20 +25,20 @@ Public Class VorschauTests
     Public Sub EnterNimmtDieVorschauAusDemBetrachter()
         Vorbereiten()
         Forms.Form1.Show()
-        File.Copy(Modell("stuhl.nif"), Path.Combine(NifBilder, "stuhl.nif"))
-        Forms.Form1.ListBox2.Items.Add("stuhl.nif")
+        File.Copy(Modell("alter stuhl.nif"), Path.Combine(NifBilder, "alter stuhl.nif"))
+        Forms.Form1.ListBox2.Items.Add("alter stuhl.nif")
         Using Meldungen As New Antworten()
             Forms.Form1.ListBox2.SelectedIndex = 0
             Assert.Equal({"Keine Vorschau gefunden"}, Meldungen.Texte)
         End Using
-        Assert.True(Warten(Function() Fenster("NifSkope - stuhl.nif")))
+        Assert.True(Warten(Function() Fenster("NifSkope - alter stuhl.nif")))
         Assert.True(Forms.Auswahl.Visible)
         Warten(Function() False, 1)
         X("xdotool", "keydown Return")
         Warten(Function() Not Forms.Auswahl.Visible, 0.3)
         X("xdotool", "keyup Return")
         Assert.True(Warten(Function() Forms.Form1.Prozess.HasExited))
-        Using Bild As New Bitmap(Path.Combine(Ordner, "Bilder/stuhl.nif.jpg"))
+        Using Bild As New Bitmap(Path.Combine(Ordner, "Bilder/alter stuhl.nif.jpg"))
             Assert.Equal(Forms.Auswahl.ClientSize, Bild.Size)
             ' The viewer's dark background, with its light text in the middle.
             Assert.True(Bild.GetPixel(5, 5).GetBrightness() < 0.25)
@@ -55,6 +55,7 @@ Public Class VorschauTests
         File.Copy(Modell("stuhl.nif"), Path.Combine(NifBilder, "stuhl.nif"))
         Forms.Form1.ListBox2.Items.Add("stuhl.nif")
         Forms.Form1.ListBox2.SelectedIndex = 0
+        Environment.CurrentDirectory = Path.GetTempPath()
         GetType(Control).GetMethod("OnMouseDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Forms.Form1.ListBox2, {New MouseEventArgs(MouseButtons.Left, 2, 10, 10, 0)})
         Assert.Null(Forms.Form1.PictureBox1.Image)
         Assert.True(Forms.Auswahl.Visible)
@@ -87,5 +88,22 @@ Public Class VorschauTests
             End Using
         Next
         Assert.Equal("500", Forms.Form1.TextBox1.Text)
+
+        Using Meldungen As New Antworten()
+            For Each Eingabe In {"abc", "0"}
+                Forms.Form1.Button1.PerformClick()
+                Forms.Form1.TextBox1.Text = Eingabe
+                Forms.Form1.Button2.PerformClick()
+                Assert.True(Forms.Form1.TabControl1.Visible)
+            Next
+
+            ' An entry without a preview: its viewer opens, and nothing is there to save yet.
+            Forms.Form1.ListBox2.Items.Add("tisch.nif")
+            Forms.Form1.ListBox2.SelectedIndex = 1
+            Forms.Form1.RadioButton1.Checked = True
+            Forms.Form1.Button2.PerformClick()
+            Assert.Equal({"Keine gültige Größe", "Keine gültige Größe", "Keine Vorschau gefunden", "Keine Vorschau gefunden"}, Meldungen.Texte)
+            Assert.False(File.Exists(Path.Combine(Ordner, "Icons", "tisch.nif-32x32.ico")))
+        End Using
     End Sub
 End Class

@@ -11,8 +11,8 @@ Public Class NifSkope
         Application.Run(New NifSkope(Argumente(0)))
     End Sub
 
-    ' The path is relative to the working directory ("NifSkope/NifBilder/<entry>") or absolute in
-    ' Windows' form, as a command-line start passes it.
+    ' The path is the entry's copy beside the program, or the file that a command-line start was
+    ' given, in Windows' form.
     Public Sub New(ByVal Pfad As String)
         Pfad = Pfad.Replace("\", "/")
         Dim reader As New IO.StreamReader(Pfad)
