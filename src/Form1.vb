@@ -54,11 +54,11 @@ Public Class Form1
         ' The loop runs backwards so that RemoveAt does not shift entries not yet visited. A name
         ' already listed is moved to the end instead of being duplicated.
         For X = ListBox2.Items.Count - 1 To 0 Step -1
-            If ListBox2.Items(X) = DirectCast(FileName, String) Then
+            If ListBox2.Items(X) = FileName Then
                 ListBox2.Items.RemoveAt(X)
             End If
         Next
-        ListBox2.Items.Add(DirectCast(FileName, String))
+        ListBox2.Items.Add(FileName)
     End Sub
 
     Private Sub ListBox2_DragEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles ListBox2.DragEnter
@@ -194,12 +194,12 @@ Public Class Form1
 
 
         For X = ListBox2.Items.Count - 1 To 0 Step -1
-            If ListBox2.Items(X) = DirectCast(FileName, String) Then
+            If ListBox2.Items(X) = FileName Then
                 ListBox2.Items.RemoveAt(X)
                 selection = True
             End If
         Next
-        ListBox2.Items.Add(DirectCast(FileName, String))
+        ListBox2.Items.Add(FileName)
     End Sub
 
     Dim FileName As String
@@ -268,10 +268,7 @@ Public Class Form1
         ' Black pixels of the preview become transparent in the icon.
         bmpOrig.MakeTransparent(Color.Black)
 
-        Dim nWid As Integer = CInt(Val(x))
-        Dim nHgt As Integer = CInt(Val(y))
-
-        Dim bmpNew As Bitmap = New Bitmap(nWid, nHgt)
+        Dim bmpNew As Bitmap = New Bitmap(x, y)
 
 
         Dim gNew As Graphics = Graphics.FromImage(bmpNew)
@@ -280,7 +277,7 @@ Public Class Form1
 
         ' The whole preview is stretched to the target without keeping its aspect. For example,
         ' 400x300 becomes 64x64.
-        gNew.DrawImage(bmpOrig, New Rectangle(0, 0, nWid, nHgt), New Rectangle(0, 0, bmpOrig.Width, bmpOrig.Height), GraphicsUnit.Pixel)
+        gNew.DrawImage(bmpOrig, New Rectangle(0, 0, x, y), New Rectangle(0, 0, bmpOrig.Width, bmpOrig.Height), GraphicsUnit.Pixel)
 
         gNew.Dispose()
         If Not IO.Directory.Exists(Application.StartupPath + "/Icons") Then
