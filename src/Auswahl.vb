@@ -5,10 +5,10 @@ Public Class Auswahl
         Timer1.Enabled = Me.Visible
     End Sub
 
-    ' Enter (key code 13) takes the picture, even while NifSkope has the focus. Other keys and the
-    ' mouse buttons do nothing.
+    ' Enter takes the picture, even while NifSkope has the focus. Other keys and the mouse buttons
+    ' do nothing.
     Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
-        If Form1.getkeypress() <> 13 Then
+        If Form1.getkeypress() <> Keys.Enter Then
             Exit Sub
         End If
         Dim Bereich As Rectangle = Me.RectangleToScreen(Me.ClientRectangle)

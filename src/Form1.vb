@@ -42,7 +42,7 @@ Public Class Form1
         FileName = dateiArray2(UBound(dateiArray2))
         FileName = FileName.Replace("""", "")
         If Not IO.Directory.Exists(Application.StartupPath & "/NifSkope") Then
-            MsgBox("Nifskope nicht da" & Chr(13) + Chr(10) + Application.StartupPath + "NifSkope")
+            MsgBox("Nifskope nicht da" & vbCrLf + Application.StartupPath + "NifSkope")
             Exit Sub
         End If
         ' File.Copy without overwrite throws if the target exists, so an older copy is deleted
@@ -102,7 +102,7 @@ Public Class Form1
             periodDelim.Close()
         Else
             ' Without the tick only the "0" is written, so the box stays clear and no list returns.
-            File.WriteAllText(Application.StartupPath & "/Gespeicherte Bilder.ini", "0" & Chr(13) + Chr(10))
+            File.WriteAllText(Application.StartupPath & "/Gespeicherte Bilder.ini", "0" & vbCrLf)
         End If
     End Sub
 
@@ -159,7 +159,7 @@ Public Class Form1
         FileName = ArgumentenArray2(UBound(ArgumentenArray2))
         FileName = FileName.Replace("""", "")
         If Not IO.Directory.Exists(Application.StartupPath & "/NifSkope") Then
-            MsgBox("Nifskope nicht da" & Chr(13) + Chr(10) + Application.StartupPath + "NifSkope")
+            MsgBox("Nifskope nicht da" & vbCrLf + Application.StartupPath + "NifSkope")
             Exit Sub
         End If
         If IO.File.Exists(Application.StartupPath & "/NifSkope/NifBilder/" & FileName) Then
@@ -302,7 +302,7 @@ Public Class Form1
         If ListBox2.SelectedItem = Nothing Then
             Exit Sub
         End If
-        If MsgBox("Wollen sie wirklich alles löschen?" + Chr(13) + Chr(10) + "Das Icon, Das Vorschaubild", MsgBoxStyle.YesNo) = MsgBoxResult.No Then
+        If MsgBox("Wollen sie wirklich alles löschen?" + vbCrLf + "Das Icon, Das Vorschaubild", MsgBoxStyle.YesNo) = MsgBoxResult.No Then
             Exit Sub
         End If
         ' The preview is released first so that its jpg can be deleted below.
