@@ -88,18 +88,18 @@ Public Class Form1
             End If
             ' CreateText replaces any old file. The first line holds the checkbox as "1" or "0",
             ' and each entry follows on its own line, the format Form_Load reads back.
-            Dim periodDelim As StreamWriter = File.CreateText(Application.StartupPath & "/Gespeicherte Bilder.ini")
-            Dim string1 As String
+            Dim writer As StreamWriter = File.CreateText(Application.StartupPath & "/Gespeicherte Bilder.ini")
+            Dim firstLine As String
             If CheckBox1.Checked = True Then
-                string1 = "1"
+                firstLine = "1"
             Else
-                string1 = "0"
+                firstLine = "0"
             End If
-            periodDelim.WriteLine(string1)
+            writer.WriteLine(firstLine)
             For X = 0 To ListBox2.Items.Count - 1
-                periodDelim.WriteLine(ListBox2.Items.Item(X))
+                writer.WriteLine(ListBox2.Items.Item(X))
             Next
-            periodDelim.Close()
+            writer.Close()
         Else
             ' Without the tick only the "0" is written, so the box stays clear and no list returns.
             File.WriteAllText(Application.StartupPath & "/Gespeicherte Bilder.ini", "0" & vbCrLf)
@@ -122,17 +122,17 @@ Public Class Form1
                 Exit Sub
             End If
             Dim reader As StreamReader = File.OpenText(Application.StartupPath & "/Gespeicherte Bilder.ini")
-            Dim string1 As String = reader.ReadLine
-            If string1 = "1" Then
+            Dim firstLine As String = reader.ReadLine
+            If firstLine = "1" Then
                 CheckBox1.Checked = True
             Else
                 CheckBox1.Checked = False
             End If
             Do While reader.EndOfStream = False
-                Dim string2 As String = reader.ReadLine
+                Dim entry As String = reader.ReadLine
                 ' Blank lines are skipped, so the saved list never holds empty entries.
-                If string2 <> "" Then
-                    ListBox2.Items.Add(string2)
+                If entry <> "" Then
+                    ListBox2.Items.Add(entry)
                 End If
             Loop
             reader.Close()
@@ -177,16 +177,16 @@ Public Class Form1
         ' name only once, at the end of the list.
         If IO.File.Exists(Application.StartupPath & "/Gespeicherte Bilder.ini") Then
             Dim reader As StreamReader = File.OpenText(Application.StartupPath & "/Gespeicherte Bilder.ini")
-            Dim string1 As String = reader.ReadLine
-            If string1 = "1" Then
+            Dim firstLine As String = reader.ReadLine
+            If firstLine = "1" Then
                 CheckBox1.Checked = True
             Else
                 CheckBox1.Checked = False
             End If
             Do While reader.EndOfStream = False
-                Dim string2 As String = reader.ReadLine
-                If string2 <> "" Then
-                    ListBox2.Items.Add(string2)
+                Dim entry As String = reader.ReadLine
+                If entry <> "" Then
+                    ListBox2.Items.Add(entry)
                 End If
             Loop
             reader.Close()
