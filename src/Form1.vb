@@ -284,7 +284,7 @@ Public Class Form1
             IO.Directory.CreateDirectory(Application.StartupPath + "/Icons")
         End If
         ' The size goes into the name. For example, chair.nif becomes Icons/chair.nif-64x64.ico.
-        bmpNew.Save((Application.StartupPath + "/Icons/" + ListBox2.SelectedItem + "-" + x.ToString + "x" + y.ToString + ".ico"), ImageFormat.Icon)
+        bmpNew.Save(Application.StartupPath + "/Icons/" + ListBox2.SelectedItem + "-" + x.ToString + "x" + y.ToString + ".ico", ImageFormat.Icon)
 
 
         bmpOrig.Dispose()
